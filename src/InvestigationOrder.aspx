@@ -1,9 +1,13 @@
-<%@ Page Title="" Language="VB"  AutoEventWireup="false" CodeFile="InvestigationOrder.aspx.vb" Inherits="Billing_InvestigationOrder" EnableEventValidation="false" %>
+<%@ Page Title="" Language="VB"  AutoEventWireup="false" CodeBehind="InvestigationOrder.aspx.vb" Inherits="Billing_InvestigationOrder" EnableEventValidation="false" %>
 
 <!DOCTYPE html>
 
 <html xmlns="http://www.w3.org/1999/xhtml">
 <head runat="server">
+    <script type="text/javascript" src="../node_modules/jquery/dist/jquery.min.js"></script>
+    <script type="text/javascript" src="../node_modules/jquery-ui/dist/jquery-ui.min.js"></script>
+    <link href="../node_modules/jquery-ui/dist/themes/base/jquery-ui.min.css" rel="stylesheet" type="text/css" />
+    <script type="text/javascript" src="../js/InvestigationOrder.js"></script>
     <link href="../css/EMRStyle.css" rel="stylesheet" type="text/css" />
     <link href="../css/EMRPatientRecord.css" rel="stylesheet" type="text/css" />
     <script type="text/javascript" src="../jqueryui/js/date.js"></script>
@@ -196,7 +200,7 @@
             <ContentTemplate>
 
                 <div style="margin-top: 4px;" id="ctrlpanel">
-                    <asp:UpdatePanel ID="UpdatePanel2" runat="server" style="margin-top: 4px;">
+                    <asp:UpdatePanel ID="UpdatePanel2" runat="server">
                         <ContentTemplate>
 
                             <table style="width: 100%">
