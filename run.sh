@@ -42,6 +42,8 @@ error_log $run/nginx.log;
 events {}
 http {
     access_log off;
+    # The report viewer takes its query in the address.
+    large_client_header_buffers 4 64k;
     client_body_temp_path $run/temp/body;
     fastcgi_temp_path $run/temp/fastcgi;
     proxy_temp_path $run/temp/proxy;

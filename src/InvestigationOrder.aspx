@@ -140,7 +140,7 @@
 
                                 $("#CallingPageDiv").hide();
 
-                                    self.location.href = "Investigationorder.aspx?from=Print";
+                                    self.location.href = "InvestigationOrder.aspx?from=Print";
                               
                             }
                             else if (_PrintType == 'MICROBIOLOGY') {

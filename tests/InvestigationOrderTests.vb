@@ -143,4 +143,51 @@ Public Class InvestigationOrderTests
         Assert.Contains("Dr. John Mathew", Rows()(0))
     End Sub
 
+    ' Checks what the report viewer in the page's dialog was asked for, then closes the dialog.
+    Private Function ReportThenClose() As String
+        ' A warning of the Search that the page starts may stand over it (with from=Print and no filter).
+        Js("$('.ui-dialog-content').not('#CallingPageDiv').dialog('close');")
+        Dim dialog As IWebElement = Driver.FindElement(By.CssSelector(".ui-dialog:has(#CallingPageDiv)"))
+        Assert.True(dialog.Displayed)
+        Driver.SwitchTo().Frame("CallingPageDiv")
+        Dim report As String = Driver.FindElement(By.TagName("body")).Text
+        Driver.SwitchTo().DefaultContent()
+        dialog.FindElement(By.CssSelector(".ui-dialog-titlebar-close")).Click()
+        WaitForPostBack()
+        Return report
+    End Function
+
+    <Fact>
+    Public Sub DirectPrintOpensTheReportViewerAndComesBack()
+        For Each query In {"?DirectPrint=Y", "?DirectPrint=Y&from=Print"}
+            Open(query)
+            Dim report As String = ReportThenClose()
+            Assert.Contains("Report: /EMR_Reports/CRMRptDesc/PrintModuleMapping.repx", report)
+            Assert.Contains("Get_DataSet: SELECT FTIN.ID_NO", report)
+            Assert.Contains("WHERE FTIN.PRD_FTIND_SEQ_NO = 'Y'", report)
+            Assert.EndsWith("/InvestigationOrder.aspx?from=Print", Driver.Url)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PrintOneOrderOpensTheReportViewerAndComesBackToTheList()
+        Open("")
+        Filter(Day(3), Day(0), "1", "")
+        Dim orderRows = Driver.FindElements(By.CssSelector("#outergrdInvestigation tr"))
+        Assert.Equal(2, orderRows.Count)
+        Assert.Empty(orderRows(1).FindElements(By.CssSelector(".FutureInvestigaton")))
+        orderRows(0).FindElement(By.CssSelector(".FutureInvestigaton")).Click()
+        Dim report As String = ReportThenClose()
+        Assert.Contains("PT_NO" & vbLf & "PT000001", report)
+        Assert.Contains("DO_CODE" & vbLf & "D002", report)
+        Assert.Contains("FUTUREREQ" & vbLf & "Y", report)
+        Assert.Contains("from=Print&FDATE=" & Uri.EscapeDataString(Day(3)), Driver.Url)
+        Assert.Equal(Day(3), Value("txtFDate"))
+        Assert.Equal(Day(0), Value("txtTDate"))
+        Assert.Equal("PT000001", Value("txtPatNo"))
+        Assert.Equal(2, Rows().Length)
+        Driver.FindElement(By.CssSelector("#outergrdInvestigation .Investigaton")).Click()
+        Assert.Contains("FUTUREREQ" & vbLf & "N", ReportThenClose())
+    End Sub
+
 End Class

@@ -35,3 +35,30 @@ function loadDoctors() {
 
 function loadInverstigationOrderList() {
 }
+
+// A row's print icons open the report viewer for that row's order, or for its future-date orders; closing it
+// comes back to the list as the filter shows it.
+$(document).on('click', '.Investigaton, .FutureInvestigaton', function () {
+    var row = $(this).closest('tr');
+    var report = {
+        files: '/EMR_Reports/CRMRptDesc/PrintModuleMapping.repx',
+        DO_CODE: row.find('[id*=hidDoCode]').val(),
+        PRC_MHCODE: row.find('[id*=hidMHCODE]').val(),
+        PT_NO: row.find('[id*=hidPTNO]').val(),
+        PRD_ORDERED_DATE: row.find('[id*=hidOrderDate]').val(),
+        FUTUREREQ: $(this).hasClass('FutureInvestigaton') ? 'Y' : 'N'
+    };
+    $('#CallingPageDiv').attr('src', 'IframeForms/ReportViewer/report_viewer.aspx?' + $.param(report)).show().dialog({
+        title: 'Investigation Orders',
+        width: 950,
+        height: 700,
+        modal: true,
+        close: function () {
+            $('#CallingPageDiv').attr('src', '../blank.htm').hide();
+            self.location.href = 'InvestigationOrder.aspx?' + $.param({
+                from: 'Print', FDATE: $('#txtFDate').val(), EDATE: $('#txtTDate').val(),
+                PT_NO: $('#txtPatNo').val(), DO_CODE: $('#cmbDoctor').val()
+            });
+        }
+    }).css('width', '100%');
+});

@@ -1,0 +1,1 @@
+../../../stubs/report_viewer.aspx
