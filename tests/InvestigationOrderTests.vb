@@ -40,10 +40,15 @@ Public Class InvestigationOrderTests
         Return Driver.ExecuteScript(script)
     End Function
 
-    Private Sub WaitForPostBack()
+    Private Sub WaitFor(ByVal condition As Func(Of Boolean))
         Dim wait As New WebDriverWait(Driver, TimeSpan.FromSeconds(60))
-        wait.Until(Function(d) CBool(Js("return document.readyState == 'complete' && typeof Sys != 'undefined' && " &
-                                        "!Sys.WebForms.PageRequestManager.getInstance().get_isInAsyncPostBack();")))
+        wait.Until(Function(d) condition())
+    End Sub
+
+    ' Waits for the page (a new one, where the old was marked as left) and its postback.
+    Private Sub WaitForPostBack()
+        WaitFor(Function() CBool(Js("return !window.left && document.readyState == 'complete' && typeof Sys != 'undefined' && " &
+                                    "!Sys.WebForms.PageRequestManager.getInstance().get_isInAsyncPostBack();")))
     End Sub
 
     ' Sets the filter (the dates are read-only: set as the date picker sets them) and clicks a button.
@@ -150,8 +155,10 @@ Public Class InvestigationOrderTests
         Dim dialog As IWebElement = Driver.FindElement(By.CssSelector(".ui-dialog:has(#CallingPageDiv)"))
         Assert.True(dialog.Displayed)
         Driver.SwitchTo().Frame("CallingPageDiv")
+        WaitFor(Function() Driver.FindElement(By.TagName("body")).Text.StartsWith("Report:"))
         Dim report As String = Driver.FindElement(By.TagName("body")).Text
         Driver.SwitchTo().DefaultContent()
+        Js("window.left = true;")
         dialog.FindElement(By.CssSelector(".ui-dialog-titlebar-close")).Click()
         WaitForPostBack()
         Return report
