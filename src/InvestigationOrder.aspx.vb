@@ -66,6 +66,11 @@ Partial Class Billing_InvestigationOrder
                     Else
                         strCon += " AND NVL(PRD_ORDERED_DATE,PRD_DATE) BETWEEN TO_DATE ('" + FDateConverted.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) + " 00:00:00',  'dd/MM/yyyy hh24:mi:ss')  And TO_DATE ('" & TDateConverted.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) + " 23:59:59',  'dd/MM/yyyy hh24:mi:ss')  "
                     End If
+                Else
+                    _grenscript.RunScript(Me, "ShowError('Warning','Please select a valid date');", False)
+                    _grenscript.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
+                    txtFDate.Focus()
+                    Exit Sub
                 End If
             End If
 
@@ -94,7 +99,10 @@ Partial Class Billing_InvestigationOrder
 
             End If
         Catch ex As Exception
-            resulttable.Dispose()
+            grdInvestigation.DataSource = ""
+            grdInvestigation.DataBind()
+            _grenscript.RunScript(Me, "ShowError('Error','The investigation orders could not be loaded');", False)
+            resulttable?.Dispose()
         End Try
     End Sub
     Private Sub FillCombo()

@@ -62,6 +62,19 @@ Public Class InvestigationOrderTests
         WaitForPostBack()
     End Sub
 
+    ' Runs a statement on the database that run.sh makes.
+    Private Shared Sub Database(ByVal statement As String)
+        Dim info As New ProcessStartInfo("psql") With {.UseShellExecute = False}
+        For Each argument In {"-q", "-v", "ON_ERROR_STOP=1", "-h", "127.0.0.1", "-U", "hospital", "-d", "hospital", "-c", statement}
+            info.ArgumentList.Add(argument)
+        Next
+        info.Environment("PGPASSWORD") = "hospital"
+        Using psql As Process = Process.Start(info)
+            psql.WaitForExit()
+            Assert.Equal(0, psql.ExitCode)
+        End Using
+    End Sub
+
     Private Function Value(ByVal id As String) As String
         Return Driver.FindElement(By.Id(id)).GetDomProperty("value")
     End Function
@@ -122,6 +135,17 @@ Public Class InvestigationOrderTests
             Assert.False(Driver.FindElement(By.Id("SearchListGridDiv")).Displayed)
             Js("$('.ui-dialog-content').dialog('close');")
         Next
+        ' A lookup that fails says so, and leaves none of the last search's rows.
+        Filter(Day(0), Day(0), "", "")
+        Assert.Equal(3, Rows().Length)
+        Database("ALTER TABLE PATPROCDREQMST RENAME TO PATPROCDREQMST_OFF")
+        Try
+            Filter(Day(0), Day(0), "", "")
+        Finally
+            Database("ALTER TABLE PATPROCDREQMST_OFF RENAME TO PATPROCDREQMST")
+        End Try
+        Assert.Equal("Error", Driver.FindElement(By.CssSelector(".ui-dialog .ui-dialog-title")).Text)
+        Assert.Empty(Rows())
     End Sub
 
     <Fact>
