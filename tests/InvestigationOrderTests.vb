@@ -15,7 +15,12 @@ Public Class InvestigationOrderTests
         Dim options As New ChromeOptions With {.BinaryLocation = "/usr/bin/chromium"}
         options.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking",
                              "--disable-component-update", "--disable-sync", "--no-first-run")
-        Driver = New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
+        ' chromedriver gets a port that Selenium found free, and stops at once where another process took it since.
+        Try
+            Driver = New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
+        Catch ex As WebDriverException When ex.Message.StartsWith("Cannot start the driver service")
+            Driver = New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
