@@ -9,7 +9,7 @@ Partial Class Billing_InvestigationOrder
     Inherits System.Web.UI.Page
 
 
-    Dim _grenscript As New GenFunction
+    Dim _genFunction As New GenFunction
 
     Private Sub ShowMessage(ByVal sMessage As String, Optional ByVal bAutoHide As Boolean = True)
         Dim sScript As String
@@ -30,45 +30,45 @@ Partial Class Billing_InvestigationOrder
     Private Sub Search()
         Dim strCon As String = ""
         Dim resulttable As New DataTable
-        Dim objBillindBll As New BillingBLL
+        Dim objBillingBll As New BillingBLL
         Dim criteria As New Cylaza.Mediware.CAS.Core.Criteria
         Dim HospitalSettingsDto As New HospitalSettingsDto
         Dim settings As New Cylaza.Mediware.CAS.Domain.SettingsBLL
         HospitalSettingsDto = settings.GetHospitalSettings()
         Dim strouput As New StringBuilder
         Try
-            _grenscript.RunScript(Me, "$('#divPrint').dialog('destroy');", False)
-            _grenscript.RunScript(Me, "$('#DivRightCloseButton').show();", False)
+            _genFunction.RunScript(Me, "$('#divPrint').dialog('destroy');", False)
+            _genFunction.RunScript(Me, "$('#DivRightCloseButton').show();", False)
             If txtFDate.Value = "" And txtTDate.Value = "" And cmbDoctor.Value = "" And txtPatNo.Value = "" Then
-                _grenscript.RunScript(Me, "ShowError('Warning','Please select any search criteria');", False)
-                _grenscript.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
+                _genFunction.RunScript(Me, "ShowError('Warning','Please select any search criteria');", False)
+                _genFunction.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
                 txtFDate.Focus()
                 Exit Sub
             ElseIf (txtFDate.Value.Trim.Length > 0 And txtTDate.Value.Trim.Length = 0) Then
-                _grenscript.RunScript(Me, "ShowError('Warning','Please select to date');", False)
-                _grenscript.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
+                _genFunction.RunScript(Me, "ShowError('Warning','Please select to date');", False)
+                _genFunction.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
                 txtTDate.Focus()
                 Exit Sub
             ElseIf (txtFDate.Value.Trim.Length = 0 And txtTDate.Value.Trim.Length > 0) Then
-                _grenscript.RunScript(Me, "ShowError('Warning','Please select From date');", False)
-                _grenscript.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
+                _genFunction.RunScript(Me, "ShowError('Warning','Please select From date');", False)
+                _genFunction.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
                 txtFDate.Focus()
                 Exit Sub
             ElseIf (txtFDate.Value.Trim.Length > 0 And txtTDate.Value.Trim.Length > 0) Then
                 Dim FDateConverted As New DateTime
                 Dim TDateConverted As New DateTime
-                If _grenscript.ConvertToDate(txtFDate.Value, FDateConverted, "dd/MM/yyyy") And _grenscript.ConvertToDate(txtTDate.Value, TDateConverted, "dd/MM/yyyy") Then
+                If _genFunction.ConvertToDate(txtFDate.Value, FDateConverted, "dd/MM/yyyy") And _genFunction.ConvertToDate(txtTDate.Value, TDateConverted, "dd/MM/yyyy") Then
                     If FDateConverted > TDateConverted Then
-                        _grenscript.RunScript(Me, "ShowError('Warning','From date must be less than To date');", False)
-                        _grenscript.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
+                        _genFunction.RunScript(Me, "ShowError('Warning','From date must be less than To date');", False)
+                        _genFunction.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
                         txtFDate.Focus()
                         Exit Sub
                     Else
                         strCon += " AND NVL(PRD_ORDERED_DATE,PRD_DATE) BETWEEN TO_DATE ('" + FDateConverted.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) + " 00:00:00',  'dd/MM/yyyy hh24:mi:ss')  And TO_DATE ('" & TDateConverted.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) + " 23:59:59',  'dd/MM/yyyy hh24:mi:ss')  "
                     End If
                 Else
-                    _grenscript.RunScript(Me, "ShowError('Warning','Please select a valid date');", False)
-                    _grenscript.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
+                    _genFunction.RunScript(Me, "ShowError('Warning','Please select a valid date');", False)
+                    _genFunction.RunScript(Me, "$('#SearchListGridDiv').hide();", True)
                     txtFDate.Focus()
                     Exit Sub
                 End If
@@ -84,7 +84,7 @@ Partial Class Billing_InvestigationOrder
                 strCon += " AND PATPROCDREQMST.DO_CODE = '" + cmbDoctor.Value.Trim.Replace("'", "''") + "' "
             End If
             resulttable = Nothing
-            resulttable = objBillindBll.LoadInvestigationOrders(strCon)
+            resulttable = objBillingBll.LoadInvestigationOrders(strCon)
             Dim dtResult As New DataTable
             Dim dv As DataView = New DataView(resulttable)
             dtResult = dv.ToTable(True, "PRD_ORDERED_DATE", "PT_NO", "ptc_ptname", "PtAge", "ptc_desc", "sac_alias", "doc_name", "DO_CODE", "PtGender", "PRC_MHCODE", "FutureReq")
@@ -95,13 +95,13 @@ Partial Class Billing_InvestigationOrder
             Else
                 grdInvestigation.DataSource = dtResult
                 grdInvestigation.DataBind()
-                _grenscript.RunScript(Me, "scrolltbl();", False)
+                _genFunction.RunScript(Me, "scrolltbl();", False)
 
             End If
         Catch ex As Exception
             grdInvestigation.DataSource = ""
             grdInvestigation.DataBind()
-            _grenscript.RunScript(Me, "ShowError('Error','The investigation orders could not be loaded');", False)
+            _genFunction.RunScript(Me, "ShowError('Error','The investigation orders could not be loaded');", False)
             resulttable?.Dispose()
         End Try
     End Sub
@@ -120,7 +120,7 @@ Partial Class Billing_InvestigationOrder
         objTableDoctor.Dispose()
     End Sub
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        _grenscript.CheckSession()
+        _genFunction.CheckSession()
         If Not IsPostBack Then
             If Request("from") = "Print" Then
                 If Request("FDATE") <> "" Then
@@ -147,11 +147,11 @@ Partial Class Billing_InvestigationOrder
                 FillCombo()
 
             End If
-            _grenscript.RunScript(Me, "$('#btnSearch').click();", True)
+            _genFunction.RunScript(Me, "$('#btnSearch').click();", True)
 
         End If
-        _grenscript.RunScript(Me, "scrolltbl();", True)
-        _grenscript.RunScript(Me, "calender()", True)
+        _genFunction.RunScript(Me, "scrolltbl();", True)
+        _genFunction.RunScript(Me, "calender()", True)
     End Sub
 
     Protected Sub btnSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSearch.Click
@@ -165,7 +165,7 @@ Partial Class Billing_InvestigationOrder
         cmbDoctor.SelectedIndex = 0
         txtPatNo.Value = ""
         Search()
-        _grenscript.RunScript(Me, "scrolltbl();", True)
+        _genFunction.RunScript(Me, "scrolltbl();", True)
     End Sub
 
 End Class
